@@ -1,0 +1,81 @@
+''' <summary>
+''' Shows a dialog as its caller does, and does the steps a user would in it, one a timer tick.
+''' A step that opens a message box or the About box returns when a later step closes it.
+''' </summary>
+Module Drive
+    Public ReadOnly Property OpenForm() As OpenDialogForm
+        Get
+            Return FileDialogs.My.MyProject.Forms.OpenDialogForm
+        End Get
+    End Property
+
+    Public ReadOnly Property SaveForm() As SaveDialogForm
+        Get
+            Return FileDialogs.My.MyProject.Forms.SaveDialogForm
+        End Get
+    End Property
+
+    ''' <summary>A new folder with a.wav, b.mp3, c.txt and a subfolder Sub, by its device path.</summary>
+    Public Function SoundFolder() As String
+        Dim Folder As String = "\tmp\" & Guid.NewGuid().ToString("N")
+        Directory.CreateDirectory(Folder & "\Sub")
+        For Each Name As String In {"a.wav", "b.mp3", "c.txt"}
+            File.WriteAllText(Folder & "\" & Name, Name)
+        Next
+        Return Folder
+    End Function
+
+    Public Function Names(ByVal List As ListView) As String()
+        Return List.Items.Cast(Of ListViewItem).Select(Function(Item) Item.Text).ToArray()
+    End Function
+
+    Private Pending As Queue(Of Action)
+    Private Failure As Exception
+    Private Ticker As Timer
+
+    Public Sub Run(ByVal Show As Action, ByVal ParamArray Steps() As Action)
+        Pending = New Queue(Of Action)(Steps)
+        Failure = Nothing
+        NextStep()
+        Show()
+        Ticker.Dispose()
+        If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
+    End Sub
+
+    ' Each step has a timer of its own, started before the step runs: a timer does not tick again
+    ' while its own Tick runs, and a step that shows a message box runs until a later step answers.
+    Private Sub NextStep()
+        Ticker = New Timer With {.Interval = 20}
+        AddHandler Ticker.Tick, AddressOf DoStep
+        Ticker.Start()
+    End Sub
+
+    Private Sub DoStep(ByVal sender As Object, ByVal e As EventArgs)
+        CType(sender, Timer).Dispose()
+        If Pending.Count = 0 Then
+            If Failure Is Nothing Then Failure = New Exception("The dialog is still showing after the last step.")
+            CloseAll()
+            Exit Sub
+        End If
+        Dim [Step] As Action = Pending.Dequeue()
+        NextStep()
+        Try
+            [Step]()
+        Catch ex As Exception
+            If Failure Is Nothing Then Failure = ex
+            Pending.Clear()
+            CloseAll()
+        End Try
+    End Sub
+
+    Private Sub CloseAll()
+        For Each Shown As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            Shown.DialogResult = DialogResult.Cancel
+        Next
+    End Sub
+
+    ''' <summary>The top message box or About box, answered with Result.</summary>
+    Public Function Answer(ByVal Result As DialogResult) As Action
+        Return Sub() Application.OpenForms(Application.OpenForms.Count - 1).DialogResult = Result
+    End Function
+End Module
