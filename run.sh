@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# ./run.sh test | soundmanager  (see README.md)
+# ./run.sh test | soundmanager | example FOLDER  (see README.md)
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
@@ -28,7 +28,7 @@ build() {
 
 case "${1:-}" in
 test)
-    build 001_FileDialogs/tests 002_SoundManager/tests
+    build 001_FileDialogs/tests 002_SoundManager/tests 001_FileDialogs/example
     runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     xvfb-run -a mono "$runner" \
         001_FileDialogs/tests/bin/Debug/net48/FileDialogs.Tests.dll \
@@ -38,8 +38,12 @@ soundmanager)
     build 002_SoundManager/src
     mono 002_SoundManager/src/bin/Debug/net48/SoundManager.exe
     ;;
+example)
+    build 001_FileDialogs/example
+    mono 001_FileDialogs/example/bin/Debug/net48/Example.exe "$2"
+    ;;
 *)
-    echo "usage: ./run.sh test | soundmanager" >&2
+    echo "usage: ./run.sh test | soundmanager | example FOLDER" >&2
     exit 2
     ;;
 esac

@@ -29,16 +29,35 @@ Module Drive
         Return List.Items.Cast(Of ListViewItem).Select(Function(Item) Item.Text).ToArray()
     End Function
 
+    Public Sub Pick(ByVal List As ListView, ByVal Name As String)
+        List.SelectedItems.Clear()
+        List.Items.Cast(Of ListViewItem).First(Function(Item) Item.Text = Name).Selected = True
+    End Sub
+
+    ''' <summary>A tap on the named item: the list activates on one click.</summary>
+    Public Sub Activate(ByVal List As ListView, ByVal Name As String)
+        Pick(List, Name)
+        Raise(List, "OnItemActivate", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Raises an event that only the control itself raises, such as a click or a popup.</summary>
+    Public Sub Raise(ByVal Target As Object, ByVal OnEvent As String, ByVal Args As EventArgs)
+        Target.GetType().GetMethod(OnEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {Args})
+    End Sub
+
     Private Pending As Queue(Of Action)
     Private Failure As Exception
     Private Ticker As Timer
+    Private Waited As Boolean
 
     Public Sub Run(ByVal Show As Action, ByVal ParamArray Steps() As Action)
         Pending = New Queue(Of Action)(Steps)
         Failure = Nothing
+        Waited = False
         NextStep()
         Show()
         Ticker.Dispose()
+        If Failure Is Nothing And Pending.Count > 0 Then Failure = New Exception("The dialog closed with steps left.")
         If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
     End Sub
 
@@ -52,7 +71,12 @@ Module Drive
 
     Private Sub DoStep(ByVal sender As Object, ByVal e As EventArgs)
         CType(sender, Timer).Dispose()
-        If Pending.Count = 0 Then
+        If Pending.Count = 0 And Not Waited Then
+            ' A timer that fell due while the last step ran ticks before the dialog sees its result.
+            Waited = True
+            NextStep()
+            Exit Sub
+        ElseIf Pending.Count = 0 Then
             If Failure Is Nothing Then Failure = New Exception("The dialog is still showing after the last step.")
             CloseAll()
             Exit Sub
