@@ -63,7 +63,7 @@ Public Class OSOpenDialog
             OpenDialogForm.FileNameValue = Value
             '	if the fileName contains a path, set current directory
             Dim s As String = IO.Path.GetDirectoryName(Value)
-            If Not s Is Nothing Then CurrentFolder = s
+            If s <> "" Then CurrentFolder = s.Replace("/", "\")
         End Set
     End Property
 
@@ -106,10 +106,10 @@ Public Class OSOpenDialog
     <DefaultValue("True")> _
     Public Property ConfirmDelete() As Boolean
         Get
-            Return SaveDialogForm.ConfirmDeleteValue
+            Return OpenDialogForm.ConfirmDeleteValue
         End Get
         Set(ByVal Value As Boolean)
-            SaveDialogForm.ConfirmDeleteValue = Value
+            OpenDialogForm.ConfirmDeleteValue = Value
         End Set
     End Property
 

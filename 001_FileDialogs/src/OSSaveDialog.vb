@@ -61,7 +61,7 @@ Public Class OSSaveDialog
             SaveDialogForm.FileNameValue = Value
             '	if the fileName contains a path, set current directory
             Dim s As String = System.IO.Path.GetDirectoryName(Value)
-            If Not s Is Nothing Then CurrentFolder = s
+            If s <> "" Then CurrentFolder = s.Replace("/", "\")
             '	show the file name without its path in the text box
             s = System.IO.Path.GetFileName(Value)
             If Not s Is Nothing Then

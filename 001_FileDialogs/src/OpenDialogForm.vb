@@ -144,7 +144,7 @@ Public Class OpenDialogForm
             'Adds its name in the listview with it known type of icon
             LvItem.Text = IO.Path.GetFileName(folders(Cpt))
             'full path
-            LvItem.Tag = folders(Cpt)
+            LvItem.Tag = IIf(Folder = "\", "", Folder) & "\" & LvItem.Text
             'If subdirectory is "Storage Card" mark it
             If LvItem.Text = "Storage Card" Then
                 LvItem.ImageIndex = icoCard
@@ -198,7 +198,7 @@ Public Class OpenDialogForm
             Dim LvItem As New ListViewItem
             LvItem.Text = IO.Path.GetFileName(files(Cpt))
             'full path
-            LvItem.Tag = files(Cpt)
+            LvItem.Tag = IIf(Folder = "\", "", Folder) & "\" & LvItem.Text
             LvItem.ImageIndex = icoFile
             Items.Add(LvItem)
         Next
@@ -481,7 +481,7 @@ Public Class OpenDialogForm
 
             'see if there are any subdirectories for the current one  
             'if there are, have it fill in when it is expanded  
-            CurDirs = IO.Directory.GetDirectories(CurDir)
+            CurDirs = IO.Directory.GetDirectories(StripExtraSlash(e.Node.FullPath & "\" & noDir.Text))
             If CurDirs.Count > 0 Then
                 noDir.Nodes.Add("")
             End If

@@ -106,7 +106,7 @@ Public Class SaveDialogForm
         For dCounter = 0 To subDirectories.Count - 1
             subDirItem = New ListViewItem
             subDirItem.Text = System.IO.Path.GetFileName(subDirectories(dCounter))
-            subDirItem.Tag = subDirectories(dCounter)
+            subDirItem.Tag = IIf(Folder = "\", "", Folder) & "\" & subDirItem.Text
             If subDirItem.Text = "Storage Card" Then
                 subDirItem.ImageIndex = icoCard
             Else
@@ -146,7 +146,7 @@ Public Class SaveDialogForm
         For fCounter = 0 To subFiles.Count - 1
             subFileItem = New ListViewItem
             subFileItem.Text = System.IO.Path.GetFileName(subFiles(fCounter))
-            subFileItem.Tag = subFiles(fCounter)
+            subFileItem.Tag = IIf(Folder = "\", "", Folder) & "\" & subFileItem.Text
             subFileItem.ImageIndex = icoFile
             Files.Add(subFileItem)
         Next
@@ -382,7 +382,7 @@ Public Class SaveDialogForm
                 treeNode.ImageIndex = icoCard
                 treeNode.SelectedImageIndex = icoOpenCard
             End If
-            subdSubDirectories = System.IO.Directory.GetDirectories(subDirectories(sCounter))
+            subdSubDirectories = System.IO.Directory.GetDirectories(stripExtraSlash(e.Node.FullPath & "\" & treeNode.Text))
             ' A placeholder is added only when the folder has subfolders, so leaf folders show no
             ' expand glyph.
             If subdSubDirectories.Count > 0 Then

@@ -15,16 +15,6 @@ Module Drive
         End Get
     End Property
 
-    ''' <summary>A new folder with a.wav, b.mp3, c.txt and a subfolder Sub, by its device path.</summary>
-    Public Function SoundFolder() As String
-        Dim Folder As String = "\tmp\" & Guid.NewGuid().ToString("N")
-        Directory.CreateDirectory(Folder & "\Sub")
-        For Each Name As String In {"a.wav", "b.mp3", "c.txt"}
-            File.WriteAllText(Folder & "\" & Name, Name)
-        Next
-        Return Folder
-    End Function
-
     Public Function Names(ByVal List As ListView) As String()
         Return List.Items.Cast(Of ListViewItem).Select(Function(Item) Item.Text).ToArray()
     End Function
@@ -45,6 +35,16 @@ Module Drive
         Target.GetType().GetMethod(OnEvent, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {Args})
     End Sub
 
+    ''' <summary>Lets the dialog's timer give each listed file its icon, the next step waiting.</summary>
+    Public Sub WaitForIcons(ByVal Icons As Timer)
+        Dim Until As Date = Now.AddSeconds(5)
+        Ticker.Stop()
+        Do While Icons.Enabled And Now < Until
+            Application.DoEvents()
+        Loop
+        Ticker.Start()
+    End Sub
+
     Private Pending As Queue(Of Action)
     Private Failure As Exception
     Private Ticker As Timer
@@ -57,6 +57,9 @@ Module Drive
         NextStep()
         Show()
         Ticker.Dispose()
+        ' A hidden dialog keeps its listing, whose folder goes with the test: no icon is looked for.
+        OpenForm.Timer1.Enabled = False
+        SaveForm.Timer1.Enabled = False
         If Failure Is Nothing And Pending.Count > 0 Then Failure = New Exception("The dialog closed with steps left.")
         If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
     End Sub
@@ -103,3 +106,21 @@ Module Drive
         Return Sub() Application.OpenForms(Application.OpenForms.Count - 1).DialogResult = Result
     End Function
 End Module
+
+''' <summary>A test with a folder of its own, by its device path: a.wav, b.mp3, c.txt and a subfolder Sub.</summary>
+Public MustInherit Class FolderTest
+    Implements IDisposable
+
+    Protected ReadOnly Folder As String = "\tmp\" & Guid.NewGuid().ToString("N")
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder & "\Sub")
+        For Each Name As String In {"a.wav", "b.mp3", "c.txt"}
+            File.WriteAllText(Folder & "\" & Name, Name)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
