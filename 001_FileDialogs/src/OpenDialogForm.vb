@@ -592,6 +592,8 @@ Public Class OpenDialogForm
         Else
             DestinationFileName = Me.CurrentFolderValue & "\" & copyFileName
         End If
+        ' A file pasted into its own folder stays as it is.
+        If String.Compare(copyFullFileName, DestinationFileName, True) = 0 Then Exit Sub
 
         'Ask confirmation is file exists
         If IO.File.Exists(DestinationFileName) Then

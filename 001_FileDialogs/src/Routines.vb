@@ -1,5 +1,6 @@
 Module Routines
     Private Declare Function SHGetFileInfo Lib "coredll.dll" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
+    Private Declare Function DestroyIcon Lib "coredll.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Private Const SHGFI_ICON As Integer = &H100
     Private Const SHGFI_SMALLICON As Integer = &H1
@@ -51,10 +52,11 @@ Module Routines
         End If
         Dim fileIcon As Icon = Nothing
         Try
-            fileIcon = Icon.FromHandle(sfi.hIcon)
+            fileIcon = Icon.FromHandle(sfi.hIcon).Clone()
         Catch ex As Exception
 
         End Try
+        DestroyIcon(sfi.hIcon)
         Return fileIcon
     End Function
 

@@ -472,6 +472,8 @@ Public Class SaveDialogForm
         Else
             DestinationName = CurrentFolderValue & "\" & copyFileName
         End If
+        ' A file pasted into its own folder stays as it is.
+        If String.Compare(copyFullFileName, DestinationName, True) = 0 Then Exit Sub
 
         If System.IO.File.Exists(DestinationName) Then
             If MessageBox.Show("The file '" & copyFileName & "' already exists." & Chr(13) & "Do you want to replace it?", "File exists", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then Exit Sub

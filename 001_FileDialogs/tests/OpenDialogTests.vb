@@ -18,8 +18,8 @@ Public Class OpenDialogTests
     <Fact>
     Public Sub OkNeedsAnExistingFileAndAnotherFilterListsAgain()
         Dim Dialog As New OSOpenDialog
-        Dialog.FileName = Nothing
         Dialog.CurrentFolder = Folder
+        Dialog.FileName = "a.wav"
         Dialog.Filter = Sound
         Run(AddressOf Dialog.Show,
             Sub() OpenForm.DialogResult = DialogResult.OK,
@@ -106,6 +106,7 @@ Public Class OpenDialogTests
                 Pick(OpenForm.ListView1, "b.mp3")
                 Raise(OpenForm.ContextMenu1, "OnPopup", EventArgs.Empty)
                 OpenForm.ContextualCut.PerformClick()
+                OpenForm.ContextualPaste.PerformClick()
                 Activate(OpenForm.ListView1, "Sub")
                 OpenForm.ContextualPaste.PerformClick()
                 Pick(OpenForm.ListView1, "a.wav")

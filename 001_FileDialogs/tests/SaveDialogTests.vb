@@ -58,7 +58,7 @@ Public Class SaveDialogTests
     End Sub
 
     <Fact>
-    Public Sub EditIsOffForAFolderAndAPasteOverAFileAnsweredNoChangesNothing()
+    Public Sub EditIsOffForAFolderAndAPasteIntoItsOwnFolderOrOverAFileAnsweredNoChangesNothing()
         File.WriteAllText(Folder & "\Sub\a.wav", "other")
         Dim Dialog As New OSSaveDialog
         Dialog.CurrentFolder = Folder
@@ -71,6 +71,7 @@ Public Class SaveDialogTests
                 Assert.False(SaveForm.ContextualCopy.Enabled Or SaveForm.ContextualCut.Enabled Or SaveForm.ContextualDelete.Enabled)
                 Pick(SaveForm.ListView1, "a.wav")
                 SaveForm.mnuCut.PerformClick()
+                SaveForm.mnuPaste.PerformClick()
                 Activate(SaveForm.ListView1, "Sub")
                 SaveForm.mnuPaste.PerformClick()
             End Sub,

@@ -1,6 +1,6 @@
 /* Stand-in for the device's coredll.dll: only SHGetFileInfo, which the dialogs call for a
-   file's shell icon. It gives every file the same blank 16x16 icon, made with libgdiplus so
-   that Mono's Icon.FromHandle takes its handle. */
+   file's shell icon, and DestroyIcon, which frees it. It gives every file the same blank 16x16
+   icon, made with libgdiplus so that Mono's Icon.FromHandle takes its handle. */
 
 typedef struct {
     void *hIcon;
@@ -41,4 +41,10 @@ void *SHGetFileInfo(const char *pszPath, int dwFileAttributes, SHFILEINFO *psfi,
         psfi->hIcon = 0;
     GdipDisposeImage(bitmap);
     return psfi->hIcon;
+}
+
+/* libgdiplus's icon handle is an image of its own. */
+int DestroyIcon(void *hIcon)
+{
+    return GdipDisposeImage(hIcon) == 0;
 }
