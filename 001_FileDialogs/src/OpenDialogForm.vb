@@ -45,7 +45,7 @@ Public Class OpenDialogForm
     ''' which fires FilterComboBox_SelectedIndexChanged and lists CurrentFolderValue. Later showings
     ''' keep the old filters and listing.
     ''' </summary>
-    Private Sub OpenFileForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OpenDialogForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Avoid to reinitialize the dialog if it was opened before
         If Me.FilterComboBox.SelectedIndex = -1 Then
             'Refill the filter Combo

@@ -28,7 +28,7 @@ Public Class SaveDialogForm
 
     Dim DefaultIcon As Icon = GetIcon("\Windows\Coredll.dll", True)
 
-    Private Sub OpenFileForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SaveDialogForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' If the caller has already chosen a filter, the list is left as it is.
         If FilterComboBox.SelectedIndex = -1 Then RefreshFilterComboBox()
     End Sub
