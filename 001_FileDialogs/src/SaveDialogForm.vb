@@ -365,7 +365,7 @@ Public Class SaveDialogForm
     Private Sub TreeView1_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
         Dim subDirectories() As String
         Dim sCounter As Integer
-        Dim subdSubDirectories() As String
+        Dim subSubDirectories() As String
 
         ' A non-empty first child means this node's folders are already loaded.
         If e.Node.Nodes(0).Text <> "" Then Exit Sub
@@ -382,10 +382,10 @@ Public Class SaveDialogForm
                 treeNode.ImageIndex = icoCard
                 treeNode.SelectedImageIndex = icoOpenCard
             End If
-            subdSubDirectories = System.IO.Directory.GetDirectories(stripExtraSlash(e.Node.FullPath & "\" & treeNode.Text))
+            subSubDirectories = System.IO.Directory.GetDirectories(stripExtraSlash(e.Node.FullPath & "\" & treeNode.Text))
             ' A placeholder is added only when the folder has subfolders, so leaf folders show no
             ' expand glyph.
-            If subdSubDirectories.Count > 0 Then
+            If subSubDirectories.Count > 0 Then
                 treeNode.Nodes.Add("")
             End If
             unsortedNodes.Add(New SortWrapperTree(treeNode))
