@@ -41,14 +41,12 @@ Module Routines
     End Function
     Public Function GetIcon(ByVal fName As String, Optional ByVal small As Boolean = True) As Icon
         'Get the shell icon of a file
-        Dim hImg As IntPtr
-        Dim hSml As IntPtr
         Dim sfi As New SHFILEINFO
         If Not IO.File.Exists(fName) Then Return Nothing
         If small Then
-            hSml = SHGetFileInfo(fName, 0, sfi, System.Runtime.InteropServices.Marshal.SizeOf(sfi), SHGFI_ICON Or SHGFI_SMALLICON)
+            SHGetFileInfo(fName, 0, sfi, System.Runtime.InteropServices.Marshal.SizeOf(sfi), SHGFI_ICON Or SHGFI_SMALLICON)
         Else
-            hImg = SHGetFileInfo(fName, 0, sfi, System.Runtime.InteropServices.Marshal.SizeOf(sfi), SHGFI_ICON)
+            SHGetFileInfo(fName, 0, sfi, System.Runtime.InteropServices.Marshal.SizeOf(sfi), SHGFI_ICON)
         End If
         Dim fileIcon As Icon = Nothing
         Try
