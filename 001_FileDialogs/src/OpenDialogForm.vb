@@ -165,7 +165,7 @@ Public Class OpenDialogForm
         Dim FilterParts, FilterCurrentPart() As String
 
         'keep only part embed in brackets
-        FilterParts = CType(FilterPieces(FilterComboBox.SelectedIndex * 2 + 1), String)
+        FilterParts = FilterPieces(FilterComboBox.SelectedIndex * 2 + 1)
 
         'Split string in filterparts
         FilterCurrentPart = FilterParts.Split(CChar(";"))
