@@ -112,7 +112,7 @@ Public Class OpenDialogForm
         ImageList2.Images.Clear()
         ' The first six images are copied so the ico* constants index ImageList2 too. Clearing the
         ' list each time keeps extracted icons from piling up across folders.
-        For Cpt = 0 To 5
+        For Cpt = icoUp To icoPDA
             ImageList2.Images.Add(ImageList1.Images(Cpt))
         Next
         ImageList2.Images.Add(DefaultIcon)

@@ -85,7 +85,7 @@ Public Class SaveDialogForm
         ' The first six images copy ImageList1 so that icoUp through icoPDA mean the same index in
         ' ListView1. Index 6 (icoFile) is the default icon, and extracted icons are appended after
         ' it.
-        For counter = 0 To 5
+        For counter = icoUp To icoPDA
             ImageList2.Images.Add(ImageList1.Images(counter))
         Next
         ImageList2.Images.Add(DefaultIcon)
